@@ -79,10 +79,9 @@ Public Class Form1
 
         Dim line As String
         Dim hostsfile As String = System.Environment.GetFolderPath(Environment.SpecialFolder.System) + "\drivers\etc\hosts"
-        Dim cursr As New StreamReader(hostsfile)
         ListBox3.Items.Add("Checking current block status")
         If File.Exists(hostsfile) Then
-
+            Dim cursr As New StreamReader(hostsfile)
             While cursr.Peek <> -1
                 line = cursr.ReadLine().ToString()
 
@@ -95,12 +94,12 @@ Public Class Form1
 
                 End If
             End While
+            cursr.Close()
         Else
             MsgBox("No Host File Found")
             Button2.Enabled = True
             Return
         End If
-        cursr.Close()
         sr.Close()
         ListBox3.Items.Add("Completed check of current system")
         ListBox3.Items.Add("Please wait....")

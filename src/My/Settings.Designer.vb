@@ -46,7 +46,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("163DA22EDD7689872A80F0DD92F1F1")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("4A953F75999D20205C46BEC3DD83D")>  _
         Public Property DB_HASH() As String
             Get
                 Return CType(Me("DB_HASH"),String)
