@@ -2,18 +2,9 @@
 
 Public Class StartTests
 
-    'The main window as the program makes it: the default instance of Form1, shown.
-    Friend Shared Function OpenForm1() As Form1
-        Dim form As Form1 = Global.AdBlocker.My.MyProject.Forms.Form1
-        form.Show()
-        Application.DoEvents()
-        Return form
-    End Function
-
     <Fact>
     Public Sub MainWindowOpensWithCheckAndUpdateOnly()
-        Global.AdBlocker.My.MySettings.Default.Disclaimer = "True"
-        Dim form As Form1 = OpenForm1()
+        Dim form As Form1 = Form1Tests.OpenForm1("True")
         Try
             Assert.Equal("Ad Blocker V1.0", form.Text)
             Assert.True(form.Button2.Enabled)
@@ -26,8 +17,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub DisclaimerShowsUntilAgreed()
-        Global.AdBlocker.My.MySettings.Default.Disclaimer = "FALSE"
-        Dim form As Form1 = OpenForm1()
+        Dim form As Form1 = Form1Tests.OpenForm1("FALSE")
         Dim disclaimer As agreetouse = Global.AdBlocker.My.MyProject.Forms.agreetouse
         Try
             Assert.True(disclaimer.Visible)
