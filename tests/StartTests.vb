@@ -22,7 +22,7 @@ Public Class StartTests
         Try
             Assert.True(disclaimer.Visible)
             disclaimer.Button1.PerformClick()
-            Assert.True(CBool(Global.AdBlocker.My.MySettings.Default.Disclaimer))
+            Assert.True(CBool(Form1Tests.Settings.Disclaimer))
             Assert.True(disclaimer.IsDisposed)
         Finally
             form.Close()
