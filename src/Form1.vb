@@ -12,7 +12,7 @@ Public Class Form1
         Dim attributes As FileAttribute
         attributes = File.GetAttributes(hostsfile)
 
-        If attributes.ToString().IndexOf(FileAttributes.ReadOnly.ToString()) > -1 Then
+        If (attributes And FileAttribute.ReadOnly) = FileAttribute.ReadOnly Then
 
             File.SetAttributes(hostsfile, FileAttribute.Normal)
         End If
@@ -73,6 +73,7 @@ Public Class Form1
         While sr.Peek <> -1
             ListBox1.Items.Add(sr.ReadLine().ToString())
         End While
+        sr.Close()
 
         Label1.Text = "Database Loaded"
         ListBox3.Items.Add("Completed Database Loading")
@@ -100,7 +101,6 @@ Public Class Form1
             Button2.Enabled = True
             Return
         End If
-        sr.Close()
         ListBox3.Items.Add("Completed check of current system")
         ListBox3.Items.Add("Please wait....")
 

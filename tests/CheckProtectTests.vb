@@ -41,5 +41,7 @@ Public Class CheckProtectTests
         form.Button2.PerformClick()
         Assert.DoesNotContain("Completed check of current system", Said())
         Assert.True(form.Button2.Enabled)
+        'The block list is closed again, so an Update can write it.
+        File.WriteAllText(Database, SavedDatabase)
     End Sub
 End Class
