@@ -6,7 +6,9 @@ Public Class UpdateTests
         Dim server As New Threading.Thread(Sub() AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateServer.exe")))
         server.IsBackground = True
         server.Start()
-        Threading.Thread.Sleep(1000)
+        Do 'until it listens: its first start makes its certificate
+            Threading.Thread.Sleep(100)
+        Loop Until NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpListeners().Any(Function(listener) listener.Port = 8765)
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:8765")
     End Sub
 

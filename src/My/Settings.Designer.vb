@@ -58,7 +58,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://updates.example/update/adblocker/ad_block.dat")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://updates.example/update/adblocker/ad_block.dat")>  _
         Public Property DB_URL() As String
             Get
                 Return CType(Me("DB_URL"),String)
@@ -70,7 +70,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://updates.example/update/adblocker/ad_block.md5")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://updates.example/update/adblocker/ad_block.md5")>  _
         Public Property DB_MD5() As String
             Get
                 Return CType(Me("DB_MD5"),String)
@@ -94,7 +94,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://updates.example/update/adblocker/ad_version.dat")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://updates.example/update/adblocker/ad_version.dat")>  _
         Public Property DB_Version() As String
             Get
                 Return CType(Me("DB_Version"),String)
