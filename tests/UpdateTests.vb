@@ -1,8 +1,10 @@
 Public Class UpdateTests
     Inherits Form1Tests
 
-    'The stand-in update server answers in this process; the program's own URLs reach it through the proxy.
+    'The stand-in update server answers in this process; the program's own URLs reach it through the proxy,
+    'and the program trusts its certificate from the trust store beside it.
     Shared Sub New()
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", AppDomain.CurrentDomain.BaseDirectory)
         Dim server As New Threading.Thread(Sub() AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateServer.exe")))
         server.IsBackground = True
         server.Start()

@@ -2,7 +2,8 @@
 'below its own folder (update/adblocker/...) by the request's path over HTTPS, and 404 for any other path.
 'The program's https URLs reach it as a proxy, through http_proxy=http://127.0.0.1:8765: each connection
 'asks CONNECT updates.example:443, then speaks TLS with the stand-in's own certificate for updates.example.
-'That certificate is made once with openssl beside the stand-in and added to this user's Mono trust store.
+'That certificate is made once with openssl beside the stand-in and added to a Mono trust store there
+'(.mono/ below its folder), which Mono takes as its user's store when XDG_CONFIG_HOME names that folder.
 Module Program
 
     Sub Main()
@@ -52,6 +53,8 @@ Module Program
     End Function
 
     Private Sub Run(ByVal command As String, ByVal arguments As String)
-        Process.Start(New ProcessStartInfo(command, arguments) With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False}).WaitForExit()
+        Dim start As New ProcessStartInfo(command, arguments) With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False}
+        start.EnvironmentVariables("XDG_CONFIG_HOME") = AppDomain.CurrentDomain.BaseDirectory
+        Process.Start(start).WaitForExit()
     End Sub
 End Module
