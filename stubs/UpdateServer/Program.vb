@@ -11,19 +11,23 @@ Module Program
         Dim listener As New TcpListener(IPAddress.Loopback, 8765)
         listener.Start()
         While True
-            Using client As TcpClient = listener.AcceptTcpClient()
-                ReadRequest(client.GetStream())
-                Answer(client.GetStream(), "200 Connection established", New Byte() {})
-                Using tls As New SslStream(client.GetStream())
-                    tls.AuthenticateAsServer(certificate)
-                    Dim served As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ReadRequest(tls).Split(" "c)(1).TrimStart("/"c))
-                    If File.Exists(served) Then
-                        Answer(tls, "200 OK", File.ReadAllBytes(served))
-                    Else
-                        Answer(tls, "404 Not Found", New Byte() {})
-                    End If
+            'A client that drops its connection, or refuses the certificate, ends only its own request.
+            Try
+                Using client As TcpClient = listener.AcceptTcpClient()
+                    ReadRequest(client.GetStream())
+                    Answer(client.GetStream(), "200 Connection established", New Byte() {})
+                    Using tls As New SslStream(client.GetStream())
+                        tls.AuthenticateAsServer(certificate)
+                        Dim served As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ReadRequest(tls).Split(" "c)(1).TrimStart("/"c))
+                        If File.Exists(served) Then
+                            Answer(tls, "200 OK", File.ReadAllBytes(served))
+                        Else
+                            Answer(tls, "404 Not Found", New Byte() {})
+                        End If
+                    End Using
                 End Using
-            End Using
+            Catch ex As Exception
+            End Try
         End While
     End Sub
 
