@@ -16,7 +16,11 @@ Public Class Form1
 
             File.SetAttributes(hostsfile, FileAttribute.Normal)
         End If
+        Dim hoststext As String = File.ReadAllText(hostsfile)
         Dim newhosts As New StreamWriter(hostsfile, True)
+        If hoststext.Length >= 1 AndAlso Not hoststext.EndsWith(vbLf) Then
+            newhosts.WriteLine()
+        End If
         ProgressBar1.Maximum = ListBox4.Items.Count - 1
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0

@@ -24,6 +24,14 @@ Public Class CheckProtectTests
     End Sub
 
     <Fact>
+    Public Sub ProtectStartsOnANewLineAfterAHostsFileWithoutALineEnd()
+        File.WriteAllText(HostsFile, "127.0.0.1 localhost")
+        form.Button2.PerformClick()
+        form.Button1.PerformClick()
+        Assert.Equal({"127.0.0.1 localhost"}.Concat(File.ReadAllLines(Database)), File.ReadAllLines(HostsFile))
+    End Sub
+
+    <Fact>
     Public Sub CheckStopsWhenTheDatabaseFailsItsMd5AndIsNotWanted()
         File.WriteAllText(HostsFile, "")
         Settings.DB_HASH = "0"
