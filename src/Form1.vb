@@ -155,27 +155,27 @@ Public Class Form1
         If NewVer <> My.Settings.Version.ToString().Trim Then
 
 
-            Dim MD5 As String
+            Dim remotedb As String
             Dim remotemd5 As String
 
             Try
                 remotemd5 = wc.DownloadString(My.Settings.DB_MD5)
                 ProgressBar1.Value = 3
-                MD5 = wc.DownloadString(My.Settings.DB_URL)
+                remotedb = wc.DownloadString(My.Settings.DB_URL)
                 ProgressBar1.Value = 4
                 Dim sw As StreamWriter = New StreamWriter(newdb, False)
                 ' Add some text to the file.
-                sw.Write(MD5)
+                sw.Write(remotedb)
                 sw.Close()
             Catch ex As Exception
                 ListBox3.Items.Add("ERROR: Cant find remote data, please try later!")
                 Return
             End Try
             Dim fsupdate As New FileStream(newdb, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
-            Dim md5pdate As New System.Security.Cryptography.MD5CryptoServiceProvider()
-            md5pdate.ComputeHash(fsupdate)
+            Dim md5update As New System.Security.Cryptography.MD5CryptoServiceProvider()
+            md5update.ComputeHash(fsupdate)
             fsupdate.Close()
-            Dim resultupdate As Byte() = md5pdate.Hash
+            Dim resultupdate As Byte() = md5update.Hash
 
 
             Dim hashvalueupdate As New System.Text.StringBuilder()
@@ -192,7 +192,7 @@ Public Class Form1
                 My.Settings.Save()
                 ' Write the file.
                 Dim swfinal As StreamWriter = New StreamWriter(cdb, False)
-                swfinal.Write(MD5)
+                swfinal.Write(remotedb)
                 swfinal.Close()
 
 
