@@ -75,7 +75,7 @@ Public Class Form1
         Dim sr As New StreamReader(loadfile)
 
         While sr.Peek <> -1
-            ListBox1.Items.Add(sr.ReadLine().ToString())
+            ListBox1.Items.Add(sr.ReadLine())
         End While
         sr.Close()
 
@@ -88,7 +88,7 @@ Public Class Form1
         If File.Exists(hostsfile) Then
             Dim cursr As New StreamReader(hostsfile)
             While cursr.Peek <> -1
-                line = cursr.ReadLine().ToString()
+                line = cursr.ReadLine()
 
                 If line.Length >= 1 Then
                     If line.Chars(0) = "#" Then
@@ -147,12 +147,12 @@ Public Class Form1
             Return
         End Try
         ProgressBar1.Value = 2
-        Dim NewVer As String = ver.ToString().Trim()
-        ListBox3.Items.Add("This version:   " + My.Settings.Version.ToString().Trim())
+        Dim NewVer As String = ver.Trim()
+        ListBox3.Items.Add("This version:   " + My.Settings.Version.Trim())
         ListBox3.Items.Add("Latest version: " + NewVer)
         Dim newdb As String = Application.StartupPath + "\block_db.new"
         Dim cdb As String = Application.StartupPath + "\block_db.txt"
-        If NewVer <> My.Settings.Version.ToString().Trim Then
+        If NewVer <> My.Settings.Version.Trim Then
 
 
             Dim remotedb As String
@@ -186,7 +186,7 @@ Public Class Form1
             Next
             ProgressBar1.Value = 5
             ListBox3.Items.Add("Remote Check: " + remotemd5 + " ")
-            If remotemd5 = hashvalueupdate.ToString().ToString Then
+            If remotemd5 = hashvalueupdate.ToString() Then
                 My.Settings.DB_HASH = remotemd5
                 My.Settings.Version = NewVer
                 My.Settings.Save()
