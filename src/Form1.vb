@@ -9,12 +9,12 @@ Public Class Form1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim hostsfile As String = System.Environment.GetFolderPath(Environment.SpecialFolder.System) + "\drivers\etc\hosts"
         Button1.Enabled = False
-        Dim attributes As FileAttribute
+        Dim attributes As FileAttributes
         attributes = File.GetAttributes(hostsfile)
 
-        If (attributes And FileAttribute.ReadOnly) = FileAttribute.ReadOnly Then
+        If (attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
 
-            File.SetAttributes(hostsfile, FileAttribute.Normal)
+            File.SetAttributes(hostsfile, FileAttributes.Normal)
         End If
         Dim hoststext As String = File.ReadAllText(hostsfile)
         Dim newhosts As New StreamWriter(hostsfile, True)
